@@ -142,7 +142,7 @@ OutOfHere:
         strYear = Mid(strYear, 3, 2)
         bYear = CByte("&H" & strYear)
         bMonth = CByte("&H" & Month(Now))
-        bDay = CByte("&H" & Day(Now))
+        bDay = CByte("&H" & DateAndTime.Day(Now))
         Return 1
     End Function
     Function functionSendKey4B(ByVal nMode As Byte, ByVal lNumbers() As UInt32) As Long
