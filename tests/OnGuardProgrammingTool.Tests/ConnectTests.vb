@@ -1,0 +1,16 @@
+Public Class ConnectTests
+
+    <Fact>
+    Public Sub ConnectToECUIdentifiesTheRadarAndGainsSecurityAccess()
+        Using bench As New Workshop()
+            bench.Main.ConnectToECU()
+
+            Assert.Equal(1, gReflashStatus)
+            Assert.Equal("2460671602", SWPartNumberVerifier)
+            Assert.Equal("4008715100", gPartNumber)
+            Assert.Equal("123456789012", gBarcode)
+            Assert.Contains("1.126.3.11.4.2", gSWVersion)
+            Assert.True(GainSecurityAccess(&H60) >= 0)
+        End Using
+    End Sub
+End Class
