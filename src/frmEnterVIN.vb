@@ -9,7 +9,9 @@ Public Class frmEnterVIN
             Exit Sub
         End If
         VIN = txtVIN.Text
-        ' SaveParams writes <VIN>_BEFORE.par or <VIN>_AFTER.par and closes this form.
+        ' SaveParams writes <VIN>_BEFORE.par or <VIN>_AFTER.par and closes this form. Mono ignores
+        ' that Close while this form is disabled under the dialog, so it is closed again here.
         frmSaveParameters.ShowDialog()
+        If intParSaved = 1 Then Me.Close()
     End Sub
 End Class

@@ -917,31 +917,31 @@ OutOfHere:
             writeApplicationParameters = 0
             Exit Function
         End If
-        If Trim(gPartNumber) = "4008715100" And "4008715120" Then
+        If Trim(gPartNumber) = "4008715100" Or Trim(gPartNumber) = "4008715120" Then
             calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715100_A.par")
             parametersSplit = calculationText.Split(CChar(vbCr))
-        ElseIf Trim(gPartNumber) = "4008715110" And "4008715130" Then
+        ElseIf Trim(gPartNumber) = "4008715110" Or Trim(gPartNumber) = "4008715130" Then
             calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715110_A.par")
             parametersSplit = calculationText.Split(CChar(vbCr))
-        ElseIf Trim(gPartNumber) = "4008715200" And "4008715220" Then
+        ElseIf Trim(gPartNumber) = "4008715200" Or Trim(gPartNumber) = "4008715220" Then
             calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715200_A.par")
             parametersSplit = calculationText.Split(CChar(vbCr))
-        ElseIf Trim(gPartNumber) = "4008715210" And "4008715230" Then
+        ElseIf Trim(gPartNumber) = "4008715210" Or Trim(gPartNumber) = "4008715230" Then
             calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715210_A.par")
             parametersSplit = calculationText.Split(CChar(vbCr))
-        ElseIf Trim(gPartNumber) = "4008715300" And "4008715320" Then
+        ElseIf Trim(gPartNumber) = "4008715300" Or Trim(gPartNumber) = "4008715320" Then
             calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715300_A.par")
             parametersSplit = calculationText.Split(CChar(vbCr))
-        ElseIf Trim(gPartNumber) = "4008715510" And "4008715530" Then
+        ElseIf Trim(gPartNumber) = "4008715510" Or Trim(gPartNumber) = "4008715530" Then
             calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715510_A.par")
             parametersSplit = calculationText.Split(CChar(vbCr))
-        ElseIf Trim(gPartNumber) = "4008715520" And "4008715540" Then
+        ElseIf Trim(gPartNumber) = "4008715520" Or Trim(gPartNumber) = "4008715540" Then
             calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715520_A.par")
             parametersSplit = calculationText.Split(CChar(vbCr))
-        ElseIf Trim(gPartNumber) = "4008715610" And "4008715630" Then
+        ElseIf Trim(gPartNumber) = "4008715610" Or Trim(gPartNumber) = "4008715630" Then
             calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715610_A.par")
             parametersSplit = calculationText.Split(CChar(vbCr))
-        ElseIf Trim(gPartNumber) = "4008715620" And "4008715640" Then
+        ElseIf Trim(gPartNumber) = "4008715620" Or Trim(gPartNumber) = "4008715640" Then
             calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715620_A.par")
             parametersSplit = calculationText.Split(CChar(vbCr))
         Else

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Test helper: answers the program's message boxes and dialogs while a test runs through them,
 ''' as a workshop technician would. Message boxes are answered Yes (or OK) and their texts kept;
-''' frmEnterVIN gets the VIN; frmSaveParameters is answered Yes, then OK. Any other form goes to
+''' frmEnterVIN gets the VIN (unless it is Nothing); frmSaveParameters is answered Yes, then OK. Any other form goes to
 ''' the test's own handler.
 ''' </summary>
 Friend Class DialogAnswerer
@@ -33,7 +33,7 @@ Friend Class DialogAnswerer
                     form.DialogResult = If(buttons = MessageBoxButtons.YesNo, If(AnswerYes, DialogResult.Yes, DialogResult.No), DialogResult.OK)
                 Case "frmEnterVIN"
                     Dim enter As frmEnterVIN = DirectCast(form, frmEnterVIN)
-                    If enter.txtVIN.Text = "" AndAlso done.Add(key) Then
+                    If vin IsNot Nothing AndAlso enter.txtVIN.Text = "" AndAlso done.Add(key) Then
                         enter.txtVIN.Text = vin
                         form.BeginInvoke(New MethodInvoker(AddressOf enter.btnSave.PerformClick))
                     End If

@@ -36,8 +36,11 @@ Friend Class Workshop
             File.WriteAllText(Path.Combine(Folder, name), "")
         Next
         If radarEdit IsNot Nothing Then RadarText = radarEdit(RadarText)
+        ' An ABS ECU that needs neither the E8 tool nor the E4 check.
+        File.WriteAllText(Path.Combine(Folder, "ABS.ecu"), "F1F4 08 00 01 00" & vbLf)
         ChDir(Folder)
         Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Solmeza MIRABEX\Solmeza MIRABEX PC Diagnostics\", "Vendor", "STAND-IN ADAPTER")
+        gsPath = Nothing
         gSWVersion = ""
         cAccessSample = ""
         intParSaved = 0
