@@ -52,6 +52,7 @@ Partial Class frmMain
         Me.btnCalibSpeedThresHold = New System.Windows.Forms.Button
         Me.btnStartVerify = New System.Windows.Forms.Button
         Me.Label4 = New System.Windows.Forms.Label
+        Me.btnReadFaults = New System.Windows.Forms.Button
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -326,12 +327,25 @@ Partial Class frmMain
         Me.Label4.TabIndex = 43
         Me.Label4.Text = "RALVOMEX 500kb"
         '
+        'btnReadFaults
+        '
+        Me.btnReadFaults.BackColor = System.Drawing.Color.White
+        Me.btnReadFaults.Font = New System.Drawing.Font("Arial", 14.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnReadFaults.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.btnReadFaults.Location = New System.Drawing.Point(310, 153)
+        Me.btnReadFaults.Name = "btnReadFaults"
+        Me.btnReadFaults.Size = New System.Drawing.Size(137, 129)
+        Me.btnReadFaults.TabIndex = 44
+        Me.btnReadFaults.Text = "READ FAULTS"
+        Me.btnReadFaults.UseVisualStyleBackColor = False
+        '
         'frmMain
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
         Me.ClientSize = New System.Drawing.Size(464, 377)
+        Me.Controls.Add(Me.btnReadFaults)
         Me.Controls.Add(Me.Label4)
         Me.Controls.Add(Me.btnStartVerify)
         Me.Controls.Add(Me.btnCalibSpeedThresHold)
@@ -401,5 +415,6 @@ Partial Class frmMain
     Friend WithEvents btnCalibSpeedThresHold As System.Windows.Forms.Button
     Friend WithEvents btnStartVerify As System.Windows.Forms.Button
     Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents btnReadFaults As System.Windows.Forms.Button
 
 End Class

@@ -1414,6 +1414,13 @@ Hell_Ex:
 NOVIN:
 
     End Function
+    Private Sub btnReadFaults_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReadFaults.Click
+        ConnectToECU()
+        If gReflashStatus = 1 Then
+            frmDTCs.ShowDialog()
+            Disconnect()
+        End If
+    End Sub
     Private Sub btnConnectToRadar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConnectToRadar.Click
         ConnectToECU()
     End Sub

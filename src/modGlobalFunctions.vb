@@ -31,7 +31,7 @@ Module modGlobalFunctions
     End Function
     Function CollItemExists(ByVal CollectionName As Collection, ByVal strMessage As String, ByRef blnExists As Boolean) As Integer
         On Error GoTo Err_CollItemExists
-        If VarType(CollectionName.Item(strMessage)) = vbLong Then
+        If VarType(CollectionName.Item(strMessage)) = vbInteger Then
             blnExists = True
             Exit Function
         End If
