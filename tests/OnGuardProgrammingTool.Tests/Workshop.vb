@@ -1,7 +1,5 @@
 Imports System.Text.RegularExpressions
 
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>
 ''' Test helper: a run folder laid out like the start command's (the program's installation files
 ''' from stubs/install and the stand-in radar), made the working folder, with the stand-in adapter
