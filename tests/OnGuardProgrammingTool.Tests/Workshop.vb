@@ -39,11 +39,15 @@ Friend Class Workshop
         ChDir(Folder)
         Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Solmeza MIRABEX\Solmeza MIRABEX PC Diagnostics\", "Vendor", "STAND-IN ADAPTER")
         gsPath = Nothing
+        gPartNumber = Nothing
+        SWPartNumberVerifier = Nothing
+        gBarcode = Nothing
         gSWVersion = ""
         cAccessSample = ""
         intParSaved = 0
         intFlashStatus = 0
         gReflashStatus = 0
+        gintSWVerStatus = 0
     End Sub
 
     ''' <summary>The program's own main window, shown.</summary>
