@@ -191,12 +191,13 @@ err_listbox:
         Dim strTmp1 As String, strTmp2 As String
         Dim strTmp3 As String, strTmp4 As String
         Dim strTmp5 As String
+        Dim strFileName As String
 
-        SaveFileDialog1.FileName = "C:\OnGuardReflash\FaultReports\" & SaveFileDialog1.FileName & ".txt"
+        strFileName = "C:\OnGuardReflash\FaultReports\" & SaveFileDialog1.FileName & ".txt"
 
-        If Len(SaveFileDialog1.FileName) <> 0 Then
+        If Len(strFileName) <> 0 Then
             ' This constructor overwrites an existing file of the same name.
-            Dim objWriter As New System.IO.StreamWriter(SaveFileDialog1.FileName)
+            Dim objWriter As New System.IO.StreamWriter(strFileName)
             objWriter.WriteLine()
             objWriter.WriteLine()
             objWriter.WriteLine("Fabrikam OnGuard Radar Diagnostics Fault Report")
@@ -228,7 +229,7 @@ err_listbox:
                 ' header.
                 objWriter.WriteLine(strTmp1 & vbTab & strTmp2 & vbTab & vbTab & strTmp3 & vbTab & strTmp4 & vbTab & strTmp5)
             Next i
-            lblReportFilePath.Text = "Fault Report saved to:  " & SaveFileDialog1.FileName
+            lblReportFilePath.Text = "Fault Report saved to:  " & strFileName
             objWriter.Close()
         Else
             Return

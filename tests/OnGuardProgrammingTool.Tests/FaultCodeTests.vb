@@ -6,6 +6,10 @@ Public Class FaultCodeTests
         Dim failureName As String = Nothing
         Dim reportPath As String = Nothing
         Dim rowsAfterClear As Integer = -1
+        Dim reportFile As String = Nothing
+        Dim firstReport() As String = Nothing
+        Dim secondReportPath As String = Nothing
+        Dim secondReportError As Exception = Nothing
         Dim review As Action(Of Form) = Sub(form)
                                             Dim faults As frmDTCs = DirectCast(form, frmDTCs)
                                             rows = faults.ListDTCs.Items.Cast(Of String)().ToArray()
@@ -13,11 +17,20 @@ Public Class FaultCodeTests
                                             failureName = faults.lblNameofFailure.Text
                                             faults.btnOutput.PerformClick()
                                             reportPath = faults.lblReportFilePath.Text
+                                            firstReport = File.ReadAllLines(reportFile)
                                             faults.btnClearFaults.PerformClick()
                                             rowsAfterClear = faults.ListDTCs.Items.Count
+                                            Try
+                                                faults.btnOutput.PerformClick()
+                                            Catch ex As Exception
+                                                secondReportError = ex
+                                            End Try
+                                            secondReportPath = faults.lblReportFilePath.Text
                                             faults.Close()
                                         End Sub
+        Dim faultCodes As Func(Of String(), String()) = Function(report) report.Skip(Array.IndexOf(report, "") + 1).Where(Function(l) l <> "").Skip(3).Select(Function(l) l.Substring(0, 4)).ToArray()
         Using bench As New Workshop(), answers As New DialogAnswerer(other:=review)
+            reportFile = Path.Combine(bench.Folder, "C:", "OnGuardReflash", "FaultReports", ".txt")
             bench.Main.btnReadFaults.PerformClick()
 
             Dim tab2 As String = vbTab & vbTab
@@ -29,11 +42,17 @@ Public Class FaultCodeTests
             Assert.Equal("WBCCAN_OR_ACC2_ACTV_DEMAND", failureName)
 
             Assert.Equal("Fault Report saved to:  C:\OnGuardReflash\FaultReports\.txt", reportPath)
-            Dim report() As String = File.ReadAllLines(Path.Combine(bench.Folder, "C:", "OnGuardReflash", "FaultReports", ".txt"))
-            Assert.Equal({"3606", "9F13", "1234"}, report.Skip(Array.IndexOf(report, "") + 1).Where(Function(l) l <> "").Skip(3).Select(Function(l) l.Substring(0, 4)).ToArray())
+            Assert.Equal({"3606", "9F13", "1234"}, faultCodes(firstReport))
 
             Assert.Equal(0, rowsAfterClear)
             Assert.DoesNotContain(vbLf & "DTC ", bench.RadarText)
+
+            ' A second report after Clear Faults goes to the same file: the header and no fault rows.
+            Assert.Null(secondReportError)
+            Assert.Equal(reportPath, secondReportPath)
+            Dim secondReport() As String = File.ReadAllLines(reportFile)
+            Assert.Contains("DTC" & vbTab & "STATUS" & vbTab & vbTab & "SPN" & vbTab & "FMI" & vbTab & "DESCRIPTION", secondReport)
+            Assert.Empty(faultCodes(secondReport))
         End Using
     End Sub
 End Class
