@@ -431,6 +431,7 @@ Public Class frmMain
             Else
                 ' Saves the pre-flash parameter file before anything on the radar is changed.
                 btnStartStep1.PerformClick()
+                If gReflashStatus <> 1 Then Exit Sub
             End If
         End If
 
@@ -582,15 +583,18 @@ Public Class frmMain
         System.Windows.Forms.Application.DoEvents()
         ' ConnectToECU sets gReflashStatus back to 1 and the connect mode back to 2.
         ConnectToECU()
+        If gReflashStatus <> 1 Then Exit Sub
         System.Windows.Forms.Application.DoEvents()
 
         lblStatus.Text = "Setting all Boot Loader Parameters File, Please Wait......"
         System.Windows.Forms.Application.DoEvents()
         ' The order is fixed: boot-loader writes under security level 0x60 and a reset, then the
         ' flash, then a reconnect before application parameters. Each PerformClick runs its
-        ' handler to completion before returning.
+        ' handler to completion before returning, and a failed step ends the run.
         btnStartStepECR.PerformClick()
+        If gReflashStatus <> 1 Then Exit Sub
         btnStartStep2.PerformClick()
+        If gReflashStatus <> 1 Then Exit Sub
 
         lblStatus.Text = "Disconnecting from the Radar after loading the software, Please Wait......"
         System.Windows.Forms.Application.DoEvents()
@@ -601,6 +605,7 @@ Public Class frmMain
         lblStatus.Text = "Connecting to the Radar after loading the software, Please Wait......"
         System.Windows.Forms.Application.DoEvents()
         ConnectToECU()
+        If gReflashStatus <> 1 Then Exit Sub
 
         lblStatus.Text = "Writing all Application Parameters file, Please Wait......"
         System.Windows.Forms.Application.DoEvents()
@@ -783,8 +788,7 @@ CheckVersion:
                         InStr(gSWVersion, "1.60.1.6.1.9.4.3.1.3") <= 0 AndAlso _
                         InStr(gSWVersion, "1.60.1.6.1.9.4.3.1.2") <= 0 AndAlso _
                         InStr(gSWVersion, "1.60.1.6.1.8") <= 0 AndAlso _
-                        InStr(gSWVersion, "1.60.1.6.1.5") > 0 AndAlso _
-                        InStr(gSWVersion, "1.60.1.6") <= 0) Then
+                        InStr(gSWVersion, "1.60.1.6.1.5") > 0) Then
 
                     gReflashStatus = 0
                     MsgBox("Please contact Solmeza MIRABEX!!!" + vbCr + _
@@ -853,6 +857,7 @@ CheckVersion:
         Check = ReadDataByID(7, sBuff(0), &HF1, &H94)
         If Check < 0 Then
             MsgBox("Unable to read ECU information (SW Part Number).")
+            gReflashStatus = 0
             Exit Function
         Else
             For i = 0 To 6
@@ -942,6 +947,7 @@ CheckVersion:
         Else
             MessageBox.Show("TOOLBOX 12.0 does not support the OnGuard radar software installed on this truck.  Please obtain latest TOOLBOX software or Contact Solmeza ValsaNor at 1-555-0100 for further assistance.", _
             "Important Note", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            gReflashStatus = 0
             Me.Close()
             Exit Function
         End If

@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Test helper: answers the program's message boxes and dialogs while a test runs through them,
 ''' as a workshop technician would. Message boxes are answered Yes (or OK) and their texts kept;
-''' frmEnterVIN gets the VIN (unless it is Nothing); frmSaveParameters is answered Yes, then OK. Any other form goes to
+''' frmEnterVIN gets the VIN (unless it is Nothing); frmSaveParameters is answered Yes, then OK. With AnswerYes False,
+''' message boxes and frmSaveParameters are answered No, and the VIN form is then closed. Any other form goes to
 ''' the test's own handler.
 ''' </summary>
 Friend Class DialogAnswerer
@@ -36,13 +37,16 @@ Friend Class DialogAnswerer
                     If vin IsNot Nothing AndAlso enter.txtVIN.Text = "" AndAlso done.Add(key) Then
                         enter.txtVIN.Text = vin
                         form.BeginInvoke(New MethodInvoker(AddressOf enter.btnSave.PerformClick))
+                    ElseIf Not AnswerYes AndAlso enter.txtVIN.Text <> "" AndAlso Not Application.OpenForms.OfType(Of frmSaveParameters)().Any(Function(f) f.Visible) Then
+                        form.BeginInvoke(New MethodInvoker(AddressOf enter.Close))
                     End If
                 Case "frmSaveParameters"
                     Dim save As frmSaveParameters = DirectCast(form, frmSaveParameters)
                     If save.btnOK.Visible Then
                         If done.Add(key & "OK") Then form.BeginInvoke(New MethodInvoker(AddressOf save.btnOK.PerformClick))
                     ElseIf save.btnYes.Visible AndAlso done.Add(key & "Yes") Then
-                        form.BeginInvoke(New MethodInvoker(AddressOf save.btnYes.PerformClick))
+                        Dim answer As Button = If(AnswerYes, save.btnYes, save.btnNo)
+                        form.BeginInvoke(New MethodInvoker(AddressOf answer.PerformClick))
                     End If
                 Case "frmMain", "ProgramRadar"
                 Case Else

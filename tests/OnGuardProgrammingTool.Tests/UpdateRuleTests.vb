@@ -30,6 +30,25 @@ Public Class UpdateRuleTests
             Assert.True(main.IsDisposed)
             Assert.False(File.Exists(Path.Combine(bench.Folder, Workshop.TheVIN & "_BEFORE.par")))
         End Using
+
+        ' The same radar left by a failed reflash (F1A0 unreadable) is not changed either.
+        Dim unreadable As Func(Of String, String) = Function(radar) Regex.Replace(Replace("F194", "24 60 67 99 99 20 20")(radar), "^F1A0 [0-9A-F ]*\n", "", RegexOptions.Multiline)
+        Using bench As New Workshop(unreadable), answers As New DialogAnswerer()
+            Dim original As String = bench.RadarText
+            bench.Main.btnStartProcess.PerformClick()
+
+            Assert.StartsWith("TOOLBOX 12.0 does not support the OnGuard radar software", answers.Messages(0))
+            Assert.Equal(original, bench.RadarText)
+        End Using
+
+        ' A radar with the old version 1.60.1.6.1.5 is sent back.
+        Using bench As New Workshop(Replace("F195", "4F 6E 47 75 61 72 64 50 4C 55 53 20 31 2E 36 30 2E 31 2E 36 2E 31 2E 35 20 20 20 20 20 20 20 20")), answers As New DialogAnswerer()
+            Dim original As String = bench.RadarText
+            bench.Main.btnStartProcess.PerformClick()
+
+            Assert.StartsWith("Please contact Solmeza MIRABEX!!!", answers.Messages(0))
+            Assert.Equal(original, bench.RadarText)
+        End Using
     End Sub
 
     <Fact>
@@ -52,6 +71,18 @@ Public Class UpdateRuleTests
 
             Assert.Contains("A failure occurred during reflash. Please power down vehicle in order to try again.", answers.Messages)
             Assert.True(main.IsDisposed)
+            Assert.StartsWith("00", bench.Radar("F101"))
+            Assert.StartsWith("00", bench.Radar("0106"))
+        End Using
+
+        ' A pre-flash parameter file that is not saved ends the update before the radar is changed.
+        Using bench As New Workshop(), answers As New DialogAnswerer()
+            answers.AnswerYes = False
+            bench.Main.btnStartProcess.PerformClick()
+
+            Assert.Contains("Unable to save pre-flash parameters. Please cycle power and restart process.", answers.Messages)
+            Assert.Equal("--", bench.Memory(&H54, 1))
+            Assert.StartsWith("00", bench.Radar("F101"))
         End Using
     End Sub
 End Class
