@@ -1402,8 +1402,8 @@ Hell_Ex:
         Check = RequestPGN(0, &HFE, &HEC, sBuff(0))
         If Check < 0 And numTries < 3 Then
             numTries = numTries + 1
-            ReadVIN(numTries)
-        ElseIf numTries = 3 Then
+            Return ReadVIN(numTries)
+        ElseIf Check < 0 Then
             'READ VIN FAILURE
             GoTo NOVIN
         End If

@@ -18,6 +18,15 @@ Public Class HiddenButtonTests
             Assert.Equal("4008715100", gPartNumber)
             Assert.Equal("30", bench.Radar("F1F0").Split(" "c)(7))
             Assert.Equal({"VIN is:  " & Workshop.TheVIN, "Wrote incorrect 0x30 data into ECU!"}, answers.Messages)
+
+            ' A vehicle that never answers for its VIN: no VIN is read after the retries.
+            Disconnect()
+            bench.RadarText = bench.RadarText.Replace(vbLf & "PGN FEEC ", vbLf & "PGN FEED ")
+            main.btnConnectToRadar.PerformClick()
+            main.btnReadVIN.PerformClick()
+
+            Assert.Equal(Workshop.TheVIN, gVIN)
+            Assert.Equal(2, answers.Messages.Count)
         End Using
     End Sub
 End Class
