@@ -510,12 +510,13 @@ Public Class frmMain
             stringValue = "Default3"
             DWORDValue = 3
             ' After the tool exits, its outcome is taken from AppName and Version under
-            ' HKLM\Software\AppReg. The key is opened writable.
-            oRead = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\AppReg", True)
-
-            stringValue = oRead.GetValue("AppName")
-            DWORDValue = oRead.GetValue("Version")
-            oRead.Close()
+            ' HKLM\Software\AppReg, opened read-only. Without the key the defaults above stay.
+            oRead = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\AppReg")
+            If oRead IsNot Nothing Then
+                stringValue = oRead.GetValue("AppName")
+                DWORDValue = oRead.GetValue("Version")
+                oRead.Close()
+            End If
 
             ' "fail" with 0 stops the run, and so does "RegApp" or Version 2. "pass" with 1
             ' continues. Any other combination matches no branch, and the update continues.
