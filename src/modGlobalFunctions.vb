@@ -304,6 +304,7 @@ OutOfHere:
                 For Count = 0 To UBound(Data)
                     If DataReadBack(Count) <> Data(Count) Then
                         MsgBox("Data written and read back from ECU do not match.")
+                        GoTo OutOfHere
                     End If
                 Next Count
                 WriteVersion = 1
@@ -427,6 +428,7 @@ OutOfHere:
                 For Count = 0 To UBound(Data)
                     If DataReadBack(Count) <> Data(Count) Then
                         MsgBox("Data written and read back from ECU do not match.")
+                        GoTo OutOfHere
                     End If
                 Next Count
                 WriteVersion = 1
@@ -495,6 +497,7 @@ OutOfHere:
         For Count = 0 To UBound(Data)
             If DataReadBack(Count) <> Data(Count) Then
                 MsgBox("Data written and read back from ECU do not match.")
+                Exit Function
             End If
         Next Count
 
@@ -1448,12 +1451,12 @@ OutOfHere:
                                                     gReflashStatus = 0
                                                 Else
                                                     ECU = -1
-                                                    ECU = DLLFunctions.ReadDataByID(SW_Complete_VerifyLength, SW_Complete_Verify(0), 241, 1)
+                                                    ECU = DLLFunctions.ReadDataByID(SW_Complete_VerifyLength, SW_Complete_VerifyRead(0), 241, 1)
                                                     If ECU < 0 Then
                                                         MsgBox("Unable to read ECU information (SW Version Number).")
                                                         gReflashStatus = 0
                                                     Else
-                                                        For CountERead = 0 To UBound(SW_Version_NumberRead)
+                                                        For CountERead = 0 To UBound(SW_Complete_VerifyRead)
                                                             If SW_Complete_VerifyRead(CountERead) <> SW_Complete_Verify(CountERead) Then
                                                                 MsgBox("Unable to Verify ECU information (SW Version Number ).")
                                                                 gReflashStatus = 0
