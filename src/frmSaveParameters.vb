@@ -76,6 +76,7 @@ Public Class frmSaveParameters
                     Status = LoadDataIDsECR1()
                 End If
                 If Status <> 0 Then
+                    ParSave.Close()
                     MsgBox("Error loading the DataID list.")
                     intStatus = 0
                 Else
@@ -95,6 +96,8 @@ Public Class frmSaveParameters
                             ' Sized to exactly intSize bytes, at indexes 0 to intSize - 1.
                             ReDim temparray(0 To DataID(j).intSize - 1)
                             Status = ReadDataByID(DataID(j).intSize, temparray(0), DataID(j).HOB, DataID(j).LOB)
+                            ' An identifier that the ECU does not answer is left out of the file.
+                            If Status < 0 Then Continue For
                             Call TwoDigitHex(strHOB, Hex(DataID(j).HOB))
                             Call TwoDigitHex(strLOB, Hex(DataID(j).LOB))
                             ' Each identifier starts a new line: the HOB and LOB hex text, a

@@ -16,18 +16,18 @@ Module modDataIdentifiers
 		
 		Dim instItem As Integer
 		
-		' DataID has 183 rows (0 to 182), one per TDataIDs entry. The first loop indexes TDataIDs
+		' DataID has 184 rows (0 to 183), one per TDataIDs entry. The first loop indexes TDataIDs
 		' and tmpDataID by UBound(DataID), so this bound must stay equal to theirs. If DataID were
-		' larger, the loop would run past them and return -1. To add an identifier, raise 182 here
+		' larger, the loop would run past them and return -1. To add an identifier, raise 183 here
 		' and in both declarations below.
-		ReDim Preserve DataID(182)
+		ReDim Preserve DataID(183)
 		
 		' Entries may be listed in any order, because the table is sorted before it is copied out.
 		' Groups 5, F0, F1 and FD each appear in more than one block further down.
-		Dim TDataIDs(182) As DataIdentifier
+		Dim TDataIDs(183) As DataIdentifier
 		' Holds one combined 16-bit code per entry. These codes are sorted independently of
 		' TDataIDs and then matched back to their entries.
-		Dim tmpDataID(182) As Integer
+		Dim tmpDataID(183) As Integer
 		
 		'Controller Selector Layer Instructions
 		TDataIDs(0).HOB = &H1S
@@ -40,9 +40,9 @@ Module modDataIdentifiers
 		TDataIDs(2).LOB = &H7S
 		TDataIDs(2).intSize = 16
 		'Record Layout Block
-		TDataIDs(2).HOB = &H5S
-		TDataIDs(2).LOB = &H3S
-		TDataIDs(2).intSize = 19
+		TDataIDs(183).HOB = &H5S
+		TDataIDs(183).LOB = &H3S
+		TDataIDs(183).intSize = 19
 		'UserTextBlock
 		TDataIDs(3).HOB = &H5S
 		TDataIDs(3).LOB = &H4S
@@ -717,8 +717,8 @@ Module modDataIdentifiers
 		' rely on this step.
 		Array.Sort(tmpDataID)
 		
-		' Each sorted code is matched back to its entry by a full scan of TDataIDs. That is 183 ×
-		' 183 comparisons, which is acceptable at this table size.
+		' Each sorted code is matched back to its entry by a full scan of TDataIDs. That is 184 ×
+		' 184 comparisons, which is acceptable at this table size.
 		For curIndex = 0 To UBound(tmpDataID)
 			' Clears the row first so that nothing from an earlier call survives. A code with no
 			' matching entry leaves the row as zeros.

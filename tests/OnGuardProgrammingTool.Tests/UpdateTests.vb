@@ -8,7 +8,8 @@ Public Class UpdateTests
 
     <Fact>
     Public Sub UpdateRunsFromStartToComplete()
-        Using bench As New Workshop(), answers As New DialogAnswerer()
+        ' A radar that does not answer for F1CE.
+        Using bench As New Workshop(Function(radar) Regex.Replace(radar, "^F1CE [0-9A-F ]*\n", "", RegexOptions.Multiline)), answers As New DialogAnswerer()
             bench.Main.btnStartProcess.PerformClick()
 
             Assert.Equal("COMPLETE", bench.Main.btnStartProcess.Text)
@@ -16,6 +17,7 @@ Public Class UpdateTests
             Dim after As String = File.ReadAllText(Path.Combine(bench.Folder, Workshop.TheVIN & "_AFTER.par"))
             Assert.Equal("00 00", ParLine(before, "F101").Substring(0, 5))
             Assert.Equal("BA 00", ParLine(after, "F101").Substring(0, 5))
+            Assert.DoesNotMatch("(?m)^F1CE", before)
             Dim parameters As String = File.ReadAllText(Path.Combine(bench.Folder, "Par File", "4008715100_A.par"))
             For Each identifier As String In {"0106", "0510", "FD33", "FE00"}
                 Assert.Equal(ParLine(parameters, identifier), bench.Radar(identifier))
@@ -26,6 +28,11 @@ Public Class UpdateTests
             Assert.Equal("03 00 04", bench.Memory(&H7E, 3))
             Assert.Equal("00 00 1D 0F 00 00 1D 0F", bench.Memory(&H1516, 8))
         End Using
+
+        ' The other radar software's parameter file holds both 0107 and 0503.
+        Assert.Equal(0, LoadDataIDs())
+        Assert.Contains(DataID, Function(d) d.HOB = 1 AndAlso d.LOB = 7 AndAlso d.intSize = 16)
+        Assert.Contains(DataID, Function(d) d.HOB = 5 AndAlso d.LOB = 3 AndAlso d.intSize = 19)
     End Sub
 
     <Fact>
