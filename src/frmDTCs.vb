@@ -72,15 +72,14 @@ Public Class frmDTCs
             lstDTC(intLine) &= TwoDigitHex(strTmp, Hex(bytFaults(intPos + 1)))
             lstDTC(intLine) &= TwoDigitHex(strTmp, Hex(bytFaults(intPos + 2)))
             'status bit
-            lstStatus(intLine) = Hex(bytFaults(intPos + 3))
+            lstStatus(intLine) = TwoDigitHex(strTmp, Hex(bytFaults(intPos + 3)))
             ConvertDTCToSPNFMI(lstDTC(intLine), lstSPN(intLine), lstFMI(intLine))
             ' The collection key is the first four hex characters followed by the FMI. The list
             ' shows only those four.
             lstDTC(intLine) = Mid(lstDTC(intLine), 1, 4) & lstFMI(intLine)
             strStatus = Mid(lstStatus(intLine), 2, 1)
             ' An even second hex digit means Stored and an odd one means Active, which is bit 0.
-            ' For example, &H24 is Stored and &H25 is Active. A status below &H10 gives one hex
-            ' digit, so this digit is empty and the row counts as Active.
+            ' For example, &H24 is Stored and &H25 is Active; &H04 is Stored too.
             If strStatus = "0" Or strStatus = "2" Or strStatus = "4" Or strStatus = "6" Or strStatus = "8" Or strStatus = "A" Or strStatus = "C" Or strStatus = "E" Then
                 lstStatusWord(intLine) = "Stored"
                 intError = intError + 1
@@ -119,6 +118,8 @@ Public Class frmDTCs
         strDisplay = ListDTCs.Text
         strTmp1 = Mid(strDisplay, 1, 4)
         intPos1 = InStrRev(strDisplay, vbTab & vbTab)
+        ' No row is selected while the list is cleared or refilled.
+        If intPos1 = 0 Then Exit Sub
         ' Searching back from the last separator finds the one before the FMI. For example,
         ' "...520" & vbTab & vbTab & "3" & vbTab & vbTab & "desc" yields "3", which is padded to
         ' "03".

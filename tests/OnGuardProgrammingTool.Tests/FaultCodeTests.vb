@@ -29,7 +29,8 @@ Public Class FaultCodeTests
                                             faults.Close()
                                         End Sub
         Dim faultCodes As Func(Of String(), String()) = Function(report) report.Skip(Array.IndexOf(report, "") + 1).Where(Function(l) l <> "").Skip(3).Select(Function(l) l.Substring(0, 4)).ToArray()
-        Using bench As New Workshop(), answers As New DialogAnswerer(other:=review)
+        ' A fourth fault, stored with a status below &H10.
+        Using bench As New Workshop(Function(radar) radar.Replace(vbLf & "DTC 12 34 0F 24" & vbLf, vbLf & "DTC 12 34 0F 24" & vbLf & "DTC 56 78 05 04" & vbLf)), answers As New DialogAnswerer(other:=review)
             reportFile = Path.Combine(bench.Folder, "C:", "OnGuardReflash", "FaultReports", ".txt")
             bench.Main.btnReadFaults.PerformClick()
 
@@ -39,10 +40,11 @@ Public Class FaultCodeTests
                          rows.Take(2).ToArray())
             Assert.StartsWith("1234" & tab2 & "Stored" & tab2, rows(2))
             Assert.EndsWith(tab2 & "Not found. Contact Fabrikam Support at 555-0100 for further assistance.", rows(2))
+            Assert.StartsWith("5678" & tab2 & "Stored" & tab2, rows(3))
             Assert.Equal("WBCCAN_OR_ACC2_ACTV_DEMAND", failureName)
 
             Assert.Equal("Fault Report saved to:  C:\OnGuardReflash\FaultReports\.txt", reportPath)
-            Assert.Equal({"3606", "9F13", "1234"}, faultCodes(firstReport))
+            Assert.Equal({"3606", "9F13", "1234", "5678"}, faultCodes(firstReport))
 
             Assert.Equal(0, rowsAfterClear)
             Assert.DoesNotContain(vbLf & "DTC ", bench.RadarText)
