@@ -82,7 +82,7 @@ Module modLoadExplainedErrors
         aryExplainedErrors(54) = "CAN Out of Range for signal ERC1_ACTRET_PERTRQ from Driveline Retarder"
         aryExplainedErrors(55) = "CAN Out of Range for signal ERC1_RETSEL_NONENG from Driveline Retarder"
         aryExplainedErrors(56) = "CAN Out of Range for signal ERC1_DDRET_PERTRQ from Driveline Retarder"
-        aryExplainedErrors(57) = "CAB Out of Range for signal ERC1_ACTMAX_PERTRQ from Driveline Retarder"
+        aryExplainedErrors(57) = "CAN Out of Range for signal ERC1_ACTMAX_PERTRQ from Driveline Retarder"
         aryExplainedErrors(58) = "CAN Time Out ERC1 from Engine Retarder"
         ' Indices 68 and 69 carry identical text. A technician reading only the text cannot tell
         ' these codes apart; the number is still needed.
