@@ -16,7 +16,7 @@ Public Class frmDTCs
     Dim lstStatusWord() As String 'status as Stored, Active, etc.
 
     Private Sub frmDTCs_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim intError As Integer, intLine As Integer, intFolder As Integer, intPos As Integer
+        Dim intStored As Integer, intLine As Integer, intActive As Integer, intPos As Integer
         Dim strStatus As String
         Dim bytFaults(0 To 68) As Byte
         Dim intRet As Integer
@@ -25,9 +25,9 @@ Public Class frmDTCs
         Dim strExplainedErrors As String
         Dim intBytes As Integer = 4 'each fault is 4 bytes
 
-        intError = 0
+        intStored = 0
         'Break up faults into strings of one DTC each and compare it to aryDTC's to get error number
-        intFolder = 0
+        intActive = 0
         ListDTCs.Items.Clear()
         lblNameofFailure.Text = ""
 
@@ -82,10 +82,10 @@ Public Class frmDTCs
             ' For example, &H24 is Stored and &H25 is Active; &H04 is Stored too.
             If strStatus = "0" Or strStatus = "2" Or strStatus = "4" Or strStatus = "6" Or strStatus = "8" Or strStatus = "A" Or strStatus = "C" Or strStatus = "E" Then
                 lstStatusWord(intLine) = "Stored"
-                intError = intError + 1
+                intStored = intStored + 1
             Else
                 lstStatusWord(intLine) = "Active"
-                intFolder = intFolder + 1
+                intActive = intActive + 1
             End If
             CollItemExists(DTCs, lstDTC(intLine), blnFound)
             If blnFound = True Then

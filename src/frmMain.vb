@@ -193,7 +193,7 @@ Public Class frmMain
 #Region "Connect to E8 Reflash Process"
 
 
-    Private Sub frmOrder_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         ' Every later step requires status 1. 0 marks a failure and 2 a connection failure.
         gReflashStatus = 1
@@ -876,16 +876,16 @@ CheckVersion:
         ' The recognized values decide how many bytes of identifier F1F0 are read: 28 for this
         ' one, 26 for the others. Any other value closes the form at the Else below.
         If SWPartNumberVerifier = "2460677002" Then
-            Dim VETADRBR1(27) As Byte
-            Dim SWpartnumberR1(27) As String
+            Dim ProductionData(27) As Byte
+            Dim ProductionDataHex(27) As String
             Dim VETADRDR1(16) As Byte
             Dim VETADRA(31) As Byte
 
-            Check = ReadDataByID(28, VETADRBR1(0), &HF1, &HF0)
+            Check = ReadDataByID(28, ProductionData(0), &HF1, &HF0)
 
             If Check >= 0 Then
                 For i = 0 To 27
-                    TwoDigitHex(SWpartnumberR1(i), Hex(VETADRBR1(i)))
+                    TwoDigitHex(ProductionDataHex(i), Hex(ProductionData(i)))
                 Next
             End If
 
@@ -893,57 +893,57 @@ CheckVersion:
             ' characters), the form PreFlashCheckPartNum compares against, e.g. "4008715100". If
             ' the F1F0 read failed, the array is still all Nothing, both globals become empty, and
             ' that check rejects the radar.
-            gBarcode = SWpartnumberR1(8) + SWpartnumberR1(9) + SWpartnumberR1(10) + SWpartnumberR1(11) + SWpartnumberR1(12) + SWpartnumberR1(13)
-            gPartNumber = SWpartnumberR1(18) + SWpartnumberR1(19) + SWpartnumberR1(20) + SWpartnumberR1(21) + SWpartnumberR1(22)
+            gBarcode = ProductionDataHex(8) + ProductionDataHex(9) + ProductionDataHex(10) + ProductionDataHex(11) + ProductionDataHex(12) + ProductionDataHex(13)
+            gPartNumber = ProductionDataHex(18) + ProductionDataHex(19) + ProductionDataHex(20) + ProductionDataHex(21) + ProductionDataHex(22)
 
         ElseIf SWPartNumberVerifier = "2460671262" Then
-            Dim VETADRB(25) As Byte
-            Dim SWpartnumberR(25) As String
+            Dim ProductionData(25) As Byte
+            Dim ProductionDataHex(25) As String
             Dim VETADRDR(31) As Byte
 
-            Check = ReadDataByID(26, VETADRB(0), &HF1, &HF0)
+            Check = ReadDataByID(26, ProductionData(0), &HF1, &HF0)
             If Check >= 0 Then
                 For i = 0 To 25
-                    TwoDigitHex(SWpartnumberR(i), Hex(VETADRB(i)))
+                    TwoDigitHex(ProductionDataHex(i), Hex(ProductionData(i)))
                 Next
             End If
 
-            gBarcode = SWpartnumberR(8) + SWpartnumberR(9) + SWpartnumberR(10) + SWpartnumberR(11) + SWpartnumberR(12) + SWpartnumberR(13)
-            gPartNumber = SWpartnumberR(18) + SWpartnumberR(19) + SWpartnumberR(20) + SWpartnumberR(21) + SWpartnumberR(22)
+            gBarcode = ProductionDataHex(8) + ProductionDataHex(9) + ProductionDataHex(10) + ProductionDataHex(11) + ProductionDataHex(12) + ProductionDataHex(13)
+            gPartNumber = ProductionDataHex(18) + ProductionDataHex(19) + ProductionDataHex(20) + ProductionDataHex(21) + ProductionDataHex(22)
 
         ElseIf SWPartNumberVerifier = "2460671602" Then
-            Dim VETADRB(25) As Byte
-            Dim SWpartnumberR(25) As String
+            Dim ProductionData(25) As Byte
+            Dim ProductionDataHex(25) As String
             Dim VETADRDR(31) As Byte
 
-            Check = ReadDataByID(26, VETADRB(0), &HF1, &HF0)
+            Check = ReadDataByID(26, ProductionData(0), &HF1, &HF0)
 
             If Check >= 0 Then
                 For i = 0 To 25
-                    TwoDigitHex(SWpartnumberR(i), Hex(VETADRB(i)))
+                    TwoDigitHex(ProductionDataHex(i), Hex(ProductionData(i)))
                 Next
             End If
 
-            gBarcode = SWpartnumberR(8) + SWpartnumberR(9) + SWpartnumberR(10) + SWpartnumberR(11) + SWpartnumberR(12) + SWpartnumberR(13)
-            gPartNumber = SWpartnumberR(18) + SWpartnumberR(19) + SWpartnumberR(20) + SWpartnumberR(21) + SWpartnumberR(22)
+            gBarcode = ProductionDataHex(8) + ProductionDataHex(9) + ProductionDataHex(10) + ProductionDataHex(11) + ProductionDataHex(12) + ProductionDataHex(13)
+            gPartNumber = ProductionDataHex(18) + ProductionDataHex(19) + ProductionDataHex(20) + ProductionDataHex(21) + ProductionDataHex(22)
 
         ElseIf SWPartNumberVerifier = "FFFFFFFFFF" Or SWPartNumberVerifier = "0707070707" Then
             ' Both of these values take the same 26-byte path as the recognized software part
             ' numbers.
-            Dim VETADRB(25) As Byte       'Ecu production data
-            Dim SWpartnumberR(25) As String
+            Dim ProductionData(25) As Byte       'Ecu production data
+            Dim ProductionDataHex(25) As String
             Dim VETADRDR(31) As Byte      'SW Version name
 
-            Check = ReadDataByID(26, VETADRB(0), &HF1, &HF0)
+            Check = ReadDataByID(26, ProductionData(0), &HF1, &HF0)
 
             If Check >= 0 Then
                 For i = 0 To 25
-                    TwoDigitHex(SWpartnumberR(i), Hex(VETADRB(i)))
+                    TwoDigitHex(ProductionDataHex(i), Hex(ProductionData(i)))
                 Next
             End If
 
-            gBarcode = SWpartnumberR(8) + SWpartnumberR(9) + SWpartnumberR(10) + SWpartnumberR(11) + SWpartnumberR(12) + SWpartnumberR(13)
-            gPartNumber = SWpartnumberR(18) + SWpartnumberR(19) + SWpartnumberR(20) + SWpartnumberR(21) + SWpartnumberR(22)
+            gBarcode = ProductionDataHex(8) + ProductionDataHex(9) + ProductionDataHex(10) + ProductionDataHex(11) + ProductionDataHex(12) + ProductionDataHex(13)
+            gPartNumber = ProductionDataHex(18) + ProductionDataHex(19) + ProductionDataHex(20) + ProductionDataHex(21) + ProductionDataHex(22)
 
         Else
             MessageBox.Show("TOOLBOX 12.0 does not support the OnGuard radar software installed on this truck.  Please obtain latest TOOLBOX software or Contact Solmeza ValsaNor at 1-555-0100 for further assistance.", _
@@ -1287,7 +1287,7 @@ ExitFunction:
 
             'This part number should not receive this update.
             lngPAV = 1
-            GoTo Hell_Ex
+            GoTo ExitFunction
         End If
 
         ' Returns 1 when both parameters already read back as 1, and then nothing is written.
@@ -1295,7 +1295,7 @@ ExitFunction:
         If intAlreadyModified = 1 Then
             'Already modified.
             lngPAV = 1
-            GoTo Hell_Ex
+            GoTo ExitFunction
         End If
 
         'APP_DRVDMDSR
@@ -1305,17 +1305,17 @@ ExitFunction:
         lngError = WriteDataByID(1, sBuff(0), 5, &H43)
         If lngError < 0 Then
             MsgBox("Unable to write APP_DRVDMDSR parameter.")
-            GoTo Hell_Ex
+            GoTo ExitFunction
         Else
             lngError = ReadDataByID(1, sBuff0(0), 5, &H43)
             If lngError < 0 Then
                 MsgBox("Unable to read APP_DRVDMDSR parameter from the ECU.")
-                GoTo Hell_Ex
+                GoTo ExitFunction
             Else
                 For i = 0 To UBound(sBuff)
                     If sBuff0(i) <> sBuff(i) Then
                         MsgBox("Unable to successfully write APP_DRVDMDSR parameter to ECU.")
-                        GoTo Hell_Ex
+                        GoTo ExitFunction
                     End If
                 Next
             End If
@@ -1326,24 +1326,24 @@ ExitFunction:
         lngError = WriteDataByID(1, sBuff(0), &HFD, &H33)
         If lngError < 0 Then
             MsgBox("Unable to set APP_DLO parameter.")
-            GoTo Hell_Ex
+            GoTo ExitFunction
         Else
             lngError = ReadDataByID(1, sBuff0(0), &HFD, &H33)
             If lngError < 0 Then
                 MsgBox("Unable to read APP_DLO parameter from the ECU.")
-                GoTo Hell_Ex
+                GoTo ExitFunction
             Else
                 For i = 0 To UBound(sBuff)
                     If sBuff0(i) <> sBuff(i) Then
                         MsgBox("Unable to successfully set APP_DLO parameter in ECU.")
-                        GoTo Hell_Ex
+                        GoTo ExitFunction
                     End If
                 Next
             End If
         End If
         lngPAV = 1
 
-Hell_Ex:
+ExitFunction:
 
         WriteACCThrottleParams = lngPAV
     End Function
@@ -1442,29 +1442,29 @@ NOVIN:
     Public Function ConnectPart2() As Boolean
         Dim Check As Int32 = -1
         Dim i As Integer
-        Dim VETADRB(27) As Byte
-        Dim SWpartnumber(27) As String
+        Dim ProductionData(27) As Byte
+        Dim ProductionDataHex(27) As String
         Dim VETADRA(16) As Byte
         Dim SWversionnumber(31) As Byte
         Dim SWversionname(31) As Byte
 
         ' Reads 28 bytes of F1F0 and takes barcode and part number from the same positions as
         ' ConnectToECU. gSWVersion is appended to in the same way.
-        Check = ReadDataByID(28, VETADRB(0), &HF1, &HF0)
+        Check = ReadDataByID(28, ProductionData(0), &HF1, &HF0)
         If Check < 0 Then
             MsgBox("Unable to read ECU production data.")
             gReflashStatus = 0
             Exit Function
         Else
             For i = 0 To 27
-                TwoDigitHex(SWpartnumber(i), Hex(VETADRB(i)))
+                TwoDigitHex(ProductionDataHex(i), Hex(ProductionData(i)))
             Next
 
             'BarCode
-            gBarcode = SWpartnumber(8) + SWpartnumber(9) + SWpartnumber(10) + SWpartnumber(11) + SWpartnumber(12) + SWpartnumber(13)
+            gBarcode = ProductionDataHex(8) + ProductionDataHex(9) + ProductionDataHex(10) + ProductionDataHex(11) + ProductionDataHex(12) + ProductionDataHex(13)
 
             'PartNumber
-            gPartNumber = SWpartnumber(18) + SWpartnumber(19) + SWpartnumber(20) + SWpartnumber(21) + SWpartnumber(22)
+            gPartNumber = ProductionDataHex(18) + ProductionDataHex(19) + ProductionDataHex(20) + ProductionDataHex(21) + ProductionDataHex(22)
 
         End If
         Check = -1

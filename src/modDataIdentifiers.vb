@@ -10,7 +10,7 @@ Module modDataIdentifiers
 	Public Function LoadDataIDs() As Integer
 		' Any runtime error jumps to the handler and returns -1. DataID may then hold a partly
 		' rebuilt table, because rows are written in place as the loop goes.
-		On Error GoTo myINIError
+		On Error GoTo ErrorHandler
 		Dim Ctr As Integer
 		Dim curIndex As Integer
 		
@@ -742,7 +742,7 @@ Module modDataIdentifiers
 		' Returns before the label, so a successful run never reaches the error path.
 		Return 0
 ' Reached only through On Error. No error details are kept or passed back.
-myINIError: 
+ErrorHandler: 
 		Return -1
 	End Function
 End Module

@@ -921,32 +921,32 @@ OutOfHere:
             Exit Function
         End If
         If Trim(gPartNumber) = "4008715100" Or Trim(gPartNumber) = "4008715120" Then
-            calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715100_A.par")
-            parametersSplit = calculationText.Split(CChar(vbCr))
+            parametersText = IO.File.ReadAllText(gsPath & "\Par File\4008715100_A.par")
+            parametersSplit = parametersText.Split(CChar(vbCr))
         ElseIf Trim(gPartNumber) = "4008715110" Or Trim(gPartNumber) = "4008715130" Then
-            calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715110_A.par")
-            parametersSplit = calculationText.Split(CChar(vbCr))
+            parametersText = IO.File.ReadAllText(gsPath & "\Par File\4008715110_A.par")
+            parametersSplit = parametersText.Split(CChar(vbCr))
         ElseIf Trim(gPartNumber) = "4008715200" Or Trim(gPartNumber) = "4008715220" Then
-            calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715200_A.par")
-            parametersSplit = calculationText.Split(CChar(vbCr))
+            parametersText = IO.File.ReadAllText(gsPath & "\Par File\4008715200_A.par")
+            parametersSplit = parametersText.Split(CChar(vbCr))
         ElseIf Trim(gPartNumber) = "4008715210" Or Trim(gPartNumber) = "4008715230" Then
-            calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715210_A.par")
-            parametersSplit = calculationText.Split(CChar(vbCr))
+            parametersText = IO.File.ReadAllText(gsPath & "\Par File\4008715210_A.par")
+            parametersSplit = parametersText.Split(CChar(vbCr))
         ElseIf Trim(gPartNumber) = "4008715300" Or Trim(gPartNumber) = "4008715320" Then
-            calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715300_A.par")
-            parametersSplit = calculationText.Split(CChar(vbCr))
+            parametersText = IO.File.ReadAllText(gsPath & "\Par File\4008715300_A.par")
+            parametersSplit = parametersText.Split(CChar(vbCr))
         ElseIf Trim(gPartNumber) = "4008715510" Or Trim(gPartNumber) = "4008715530" Then
-            calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715510_A.par")
-            parametersSplit = calculationText.Split(CChar(vbCr))
+            parametersText = IO.File.ReadAllText(gsPath & "\Par File\4008715510_A.par")
+            parametersSplit = parametersText.Split(CChar(vbCr))
         ElseIf Trim(gPartNumber) = "4008715520" Or Trim(gPartNumber) = "4008715540" Then
-            calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715520_A.par")
-            parametersSplit = calculationText.Split(CChar(vbCr))
+            parametersText = IO.File.ReadAllText(gsPath & "\Par File\4008715520_A.par")
+            parametersSplit = parametersText.Split(CChar(vbCr))
         ElseIf Trim(gPartNumber) = "4008715610" Or Trim(gPartNumber) = "4008715630" Then
-            calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715610_A.par")
-            parametersSplit = calculationText.Split(CChar(vbCr))
+            parametersText = IO.File.ReadAllText(gsPath & "\Par File\4008715610_A.par")
+            parametersSplit = parametersText.Split(CChar(vbCr))
         ElseIf Trim(gPartNumber) = "4008715620" Or Trim(gPartNumber) = "4008715640" Then
-            calculationText = IO.File.ReadAllText(gsPath & "\Par File\4008715620_A.par")
-            parametersSplit = calculationText.Split(CChar(vbCr))
+            parametersText = IO.File.ReadAllText(gsPath & "\Par File\4008715620_A.par")
+            parametersSplit = parametersText.Split(CChar(vbCr))
         Else
             MsgBox(" Wrong Part Number, can not receive the Parameters Changes!")
             writeApplicationParameters = 0
@@ -1149,7 +1149,7 @@ OutOfHere:
     Function verify() As Integer
 
         Dim Identification() As Byte
-        Dim ECU As Integer = -1
+        Dim ReturnCode As Integer = -1
         Dim IdentificationRead() As Byte
         Dim DiagnosticIdentificationLength As Integer
         Dim Counter As Integer
@@ -1194,17 +1194,17 @@ OutOfHere:
         Identification(2) = 1
         Identification(3) = 19
 
-        ECU = DLLFunctions.ReadDataByID(DiagnosticIdentificationLength, IdentificationRead(0), 241, 244)
-        If ECU < 0 Then
+        ReturnCode = DLLFunctions.ReadDataByID(DiagnosticIdentificationLength, IdentificationRead(0), 241, 244)
+        If ReturnCode < 0 Then
             MsgBox("Unable to read ECU information (Diagnostic Identification).")
             gReflashStatus = 0
-            GoTo Exit_Sub
+            GoTo ExitFunction
         Else
             For Counter = 0 To UBound(IdentificationRead)
                 If Identification(Counter) <> IdentificationRead(Counter) Then
                     MsgBox("Unable to Verify ECU information (Diagnostic Identification).")
                     gReflashStatus = 0
-                    GoTo Exit_Sub
+                    GoTo ExitFunction
                 End If
             Next Counter
 
@@ -1221,17 +1221,17 @@ OutOfHere:
             BootLoader_SW(5) = &H41
             BootLoader_SW(6) = &H20
 
-            ECU = DLLFunctions.ReadDataByID(BootLoader_SWLength, BootLoader_SWRead(0), 241, 242)
-            If ECU < 0 Then
+            ReturnCode = DLLFunctions.ReadDataByID(BootLoader_SWLength, BootLoader_SWRead(0), 241, 242)
+            If ReturnCode < 0 Then
                 MsgBox("Unable to read ECU information (Boot Loader SW).")
                 gReflashStatus = 0
-                GoTo Exit_Sub
+                GoTo ExitFunction
             Else
                 For Counter = 0 To UBound(BootLoader_SWRead)
                     If BootLoader_SW(Counter) <> BootLoader_SWRead(Counter) Then
                         MsgBox("Unable to Verify ECU information (Boot Loader SW).")
                         gReflashStatus = 0
-                        GoTo Exit_Sub
+                        GoTo ExitFunction
                     End If
                 Next Counter
 
@@ -1241,25 +1241,25 @@ OutOfHere:
                 ReDim ProductionDiagnostic(0 To 18)
 
                 ProductionDiagnostic(0) = &HF0
-                ECU = -1
+                ReturnCode = -1
                 cAccessSample = "E"
-                ECU = GainSecurityAccess(&H60)
-                If ECU < 0 Then
+                ReturnCode = GainSecurityAccess(&H60)
+                If ReturnCode < 0 Then
                     gReflashStatus = 0
                     MsgBox("Unable to gain MIRABEXProg security access.")
-                    GoTo Exit_Sub
+                    GoTo ExitFunction
                 Else
-                    ECU = DLLFunctions.ReadDataByID(ProductionDiagnosticLength, ProductionDiagnosticRead(0), 5, 3)
-                    If ECU < 0 Then
+                    ReturnCode = DLLFunctions.ReadDataByID(ProductionDiagnosticLength, ProductionDiagnosticRead(0), 5, 3)
+                    If ReturnCode < 0 Then
                         MsgBox("Unable to read ECU information (Diagnostic Production).")
                         gReflashStatus = 0
-                        GoTo Exit_Sub
+                        GoTo ExitFunction
                     Else
                         For Counter = 0 To 0
                             If ProductionDiagnostic(Counter) <> ProductionDiagnosticRead(Counter) Then
                                 MsgBox("Unable to Verify ECU information (Diagnostic Production).")
                                 gReflashStatus = 0
-                                GoTo Exit_Sub
+                                GoTo ExitFunction
                             End If
                         Next Counter
 
@@ -1270,22 +1270,22 @@ OutOfHere:
 
                         XCP_Protocol_State(0) = &HDC
                         XCP_Protocol_State(1) = &HBA
-                        ECU = DLLFunctions.ReadDataByID(XCP_Protocol_StateLength, XCP_Protocol_StateRead(0), 240, 0)
-                        If ECU < 0 Then
+                        ReturnCode = DLLFunctions.ReadDataByID(XCP_Protocol_StateLength, XCP_Protocol_StateRead(0), 240, 0)
+                        If ReturnCode < 0 Then
                             MsgBox("Unable to read ECU information (XCP protcol State).")
                             gReflashStatus = 0
-                            GoTo Exit_Sub
+                            GoTo ExitFunction
                         Else
                             For Counter = 0 To 1
                                 If XCP_Protocol_State(Counter) <> XCP_Protocol_StateRead(Counter) Then
                                     MsgBox("Unable to Verify ECU information (XCP protcol State).")
                                     gReflashStatus = 0
-                                    GoTo Exit_Sub
+                                    GoTo ExitFunction
                                 End If
                             Next Counter
 
                             ' Read MIRABEX SW part number. From ECU
-                            ECU = -1
+                            ReturnCode = -1
                             MIRABEX_SW_part_numberLength = 7
                             ReDim MIRABEX_SW_part_numberRead(0 To 6)
                             ReDim MIRABEX_SW_part_number(0 To 6)
@@ -1297,8 +1297,8 @@ OutOfHere:
                             MIRABEX_SW_part_number(4) = &H2
                             MIRABEX_SW_part_number(5) = &H20
                             MIRABEX_SW_part_number(6) = &H20
-                            ECU = DLLFunctions.ReadDataByID(MIRABEX_SW_part_numberLength, MIRABEX_SW_part_numberRead(0), 241, 148)
-                            If ECU < 0 Then
+                            ReturnCode = DLLFunctions.ReadDataByID(MIRABEX_SW_part_numberLength, MIRABEX_SW_part_numberRead(0), 241, 148)
+                            If ReturnCode < 0 Then
                                 MsgBox("Unable to read ECU information (MIRABEX SW part number).")
 
                             Else
@@ -1306,12 +1306,12 @@ OutOfHere:
                                     If MIRABEX_SW_part_number(Counter) <> MIRABEX_SW_part_numberRead(Counter) Then
                                         MsgBox("Unable to Verify ECU information (MIRABEX SW part number).")
                                         gReflashStatus = 0
-                                        GoTo Exit_Sub
+                                        GoTo ExitFunction
                                     End If
                                 Next Counter
 
                                 ' Read CUSTOMER SW part number. From ECU
-                                ECU = -1
+                                ReturnCode = -1
                                 MIRABEX_SW_part_numberLength = 15
                                 ReDim MIRABEX_SW_part_numberRead(0 To 14)
                                 ReDim MIRABEX_SW_part_number(0 To 14)
@@ -1332,8 +1332,8 @@ OutOfHere:
                                 MIRABEX_SW_part_number(13) = &H30
                                 MIRABEX_SW_part_number(14) = &H30
 
-                                ECU = DLLFunctions.ReadDataByID(MIRABEX_SW_part_numberLength, MIRABEX_SW_part_numberRead(0), 241, 136)
-                                If ECU < 0 Then
+                                ReturnCode = DLLFunctions.ReadDataByID(MIRABEX_SW_part_numberLength, MIRABEX_SW_part_numberRead(0), 241, 136)
+                                If ReturnCode < 0 Then
                                     MsgBox("Unable to read ECU information (MIRABEX SW part number).")
 
                                 Else
@@ -1341,12 +1341,12 @@ OutOfHere:
                                         If MIRABEX_SW_part_number(Counter) <> MIRABEX_SW_part_numberRead(Counter) Then
                                             MsgBox("Unable to Verify ECU information (MIRABEX SW part number).")
                                             gReflashStatus = 0
-                                            GoTo Exit_Sub
+                                            GoTo ExitFunction
                                         End If
                                     Next Counter
 
                                     ' Read Customer APAR part number. From ECU
-                                    ECU = -1
+                                    ReturnCode = -1
                                     Customer_APAR_part_numberLength = 15
                                     ReDim Customer_APAR_part_numberRead(0 To 14)
                                     ReDim Customer_APAR_part_number(0 To 14)
@@ -1367,8 +1367,8 @@ OutOfHere:
                                     Customer_APAR_part_number(13) = &H30
                                     Customer_APAR_part_number(14) = &H30
 
-                                    ECU = DLLFunctions.ReadDataByID(Customer_APAR_part_numberLength, Customer_APAR_part_numberRead(0), 241, 16)
-                                    If ECU < 0 Then
+                                    ReturnCode = DLLFunctions.ReadDataByID(Customer_APAR_part_numberLength, Customer_APAR_part_numberRead(0), 241, 16)
+                                    If ReturnCode < 0 Then
                                         MsgBox("Unable to read ECU information (ustomer APAR part number ).")
 
                                     Else
@@ -1376,12 +1376,12 @@ OutOfHere:
                                             If Customer_APAR_part_number(Counter) <> Customer_APAR_part_numberRead(Counter) Then
                                                 MsgBox("Unable to Verify ECU information (ustomer APAR part number ).")
                                                 gReflashStatus = 0
-                                                GoTo Exit_Sub
+                                                GoTo ExitFunction
                                             End If
                                         Next Counter
 
                                         ' Read SW Version Number . From ECU
-                                        ECU = -1
+                                        ReturnCode = -1
                                         SW_Version_NumberLength = 32
                                         ReDim SW_Version_NumberRead(0 To 31)
                                         ReDim SW_Version_Number(0 To 31)
@@ -1418,8 +1418,8 @@ OutOfHere:
                                         SW_Version_Number(29) = &H20
                                         SW_Version_Number(30) = &H20
                                         SW_Version_Number(31) = &H20
-                                        ECU = DLLFunctions.ReadDataByID(SW_Version_NumberLength, SW_Version_NumberRead(0), 241, 149)
-                                        If ECU < 0 Then
+                                        ReturnCode = DLLFunctions.ReadDataByID(SW_Version_NumberLength, SW_Version_NumberRead(0), 241, 149)
+                                        If ReturnCode < 0 Then
                                             MsgBox("Unable to read ECU information (SW Version Number).")
                                             gReflashStatus = 0
                                         Else
@@ -1427,7 +1427,7 @@ OutOfHere:
                                                 If SW_Version_Number(Counter) <> SW_Version_NumberRead(Counter) Then
                                                     MsgBox("Unable to Verify ECU information (SW Version Number ).")
                                                     gReflashStatus = 0
-                                                    GoTo Exit_Sub
+                                                    GoTo ExitFunction
                                                 End If
                                             Next Counter
 
@@ -1437,22 +1437,22 @@ OutOfHere:
                                             ReDim SW_Complete_Verify(0 To 199)
                                             SW_Complete_Verify(0) = &HBA
                                             SW_Complete_VerifyRead(0) = &HBA
-                                            ECU = -1
+                                            ReturnCode = -1
                                             Gain_Access = GainSecurityAccess(&H60)
                                             If Gain_Access < 0 Then
                                                 gReflashStatus = 0
                                                 MsgBox("Unable to gain WABCOEOL security access.")
-                                                GoTo Exit_Sub
+                                                GoTo ExitFunction
                                             Else
-                                                ECU = -1
-                                                ECU = DLLFunctions.WriteDataByID(SW_Complete_VerifyLength, SW_Complete_Verify(0), 241, 1)
-                                                If ECU < 0 Then
+                                                ReturnCode = -1
+                                                ReturnCode = DLLFunctions.WriteDataByID(SW_Complete_VerifyLength, SW_Complete_Verify(0), 241, 1)
+                                                If ReturnCode < 0 Then
                                                     MsgBox("Unable to write ECU information (SW Complete Verify).")
                                                     gReflashStatus = 0
                                                 Else
-                                                    ECU = -1
-                                                    ECU = DLLFunctions.ReadDataByID(SW_Complete_VerifyLength, SW_Complete_VerifyRead(0), 241, 1)
-                                                    If ECU < 0 Then
+                                                    ReturnCode = -1
+                                                    ReturnCode = DLLFunctions.ReadDataByID(SW_Complete_VerifyLength, SW_Complete_VerifyRead(0), 241, 1)
+                                                    If ReturnCode < 0 Then
                                                         MsgBox("Unable to read ECU information (SW Version Number).")
                                                         gReflashStatus = 0
                                                     Else
@@ -1460,7 +1460,7 @@ OutOfHere:
                                                             If SW_Complete_VerifyRead(CountERead) <> SW_Complete_Verify(CountERead) Then
                                                                 MsgBox("Unable to Verify ECU information (SW Version Number ).")
                                                                 gReflashStatus = 0
-                                                                GoTo Exit_Sub
+                                                                GoTo ExitFunction
                                                             End If
                                                         Next CountERead
                                                         verify = 1
@@ -1477,7 +1477,7 @@ OutOfHere:
             End If
         End If
 
-Exit_Sub:
+ExitFunction:
     End Function
     Function FileExists(ByVal strPathAndName As String) As Boolean
         If System.IO.File.Exists(strPathAndName) = True Then

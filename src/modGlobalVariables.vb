@@ -29,7 +29,7 @@ Module modGlobalVariables
     Public SWPartNumberVerifier As String
     Public gsPath As String
     Public cAccessSample As String
-    Public calculationText As String
+    Public parametersText As String
     Public gSWVersion As String
     Public gsAdapterVendorName As String
     Public gBarcode As String
