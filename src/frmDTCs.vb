@@ -53,7 +53,6 @@ Public Class frmDTCs
         If intRet < 0 Then Exit Sub
 
         'Load colletion of DTC's and Errors
-        DTCs = Nothing
         DTCs = New Collection
 
         LoadDTCs(DTCs)
@@ -167,7 +166,7 @@ err_listbox:
         intRet = ClearDiagnosticInformation()
         ' Only this exact return value counts as cleared. Any other value, including a negative
         ' one, reports failure.
-        If intRet = &H54S Then
+        If intRet = &H54 Then
             MsgBox("Faults have been cleared." & vbCr & vbCr & "Fault list will now refresh.")
             ' Calling the load handler directly clears the list and rebuilds the arrays and
             ' collection from a fresh read.

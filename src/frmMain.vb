@@ -8,8 +8,6 @@ Public Class frmMain
     ''' gHexFileName.
     ''' </summary>
     Public Function StartReflashProcess() As Int32
-        Dim Check As Int32
-
         ' This is the directory for the hex file...
         gHexFileName = gsPath + "\DPL1_CMS_2460671602_246067962_A.hex"
 
@@ -18,14 +16,12 @@ Public Class frmMain
         gMemSize(1) = 124
         gMemSize(2) = 194
 
-        Check = StartActualFlashing()
+        StartActualFlashing()
 
     End Function
     Public Function StartActualFlashing() As Int32
         Dim lngErrorCode As Int32 = -1
-        Dim strHexFile As String
 
-        strHexFile = gHexFileName
         ' The button caption doubles as state. The first call flashes and changes it to "Close";
         ' any later call closes the form instead of flashing again.
         If btnStart.Text = "Start Flash" Then   'if button label equals Start Flash then...
@@ -36,13 +32,11 @@ Public Class frmMain
             System.Windows.Forms.Application.DoEvents()
             ' The erase result does not stop the process. Only InitializeDownload and the later
             ' steps decide.
-            lngErrorCode = EraseFlash()
-            If lngErrorCode < 0 Then
-            End If
+            EraseFlash()
             lblStatus.Text = "Initializing file for download.  Please wait 30 seconds for programming to begin..."
             System.Windows.Forms.Application.DoEvents()
             ' The length of the path is passed along with the path itself.
-            lngErrorCode = InitializeDownload(Len(strHexFile), strHexFile)
+            lngErrorCode = InitializeDownload(Len(gHexFileName), gHexFileName)
             If lngErrorCode < 0 Then
                 gReflashStatus = 0
                 lblStatus.Text = "Unable to initialize the file for application download." + vbCr + vbCr + "Please power down, close this program, and start again."
@@ -102,7 +96,7 @@ Public Class frmMain
 
         lblStatus.Text = "Starting download of software application to radar, Please Wait...."
         System.Windows.Forms.Application.DoEvents()
-        Check = StartReflashProcess()
+        StartReflashProcess()
         System.Threading.Thread.Sleep(500)
 
         ' Status must still be 1. A 0 or 2 left by any earlier step also ends the run here.
@@ -614,10 +608,7 @@ Public Class frmMain
 
         lblStatus.Text = "Resetting Software, Please Wait......"
         System.Windows.Forms.Application.DoEvents()
-        Check = -1
-        Check = ResetECU(2)
-        If Check >= 0 Then
-        End If
+        ResetECU(2)
 
         lblStatus.Text = "Setting DPL evel parameters file and XCP Configuration, Please Wait......"
         System.Windows.Forms.Application.DoEvents()
@@ -628,10 +619,7 @@ Public Class frmMain
         lblStatus.Text = "Set Calib_Speed_Thres Hold Parameter file, Please Wait......"
         System.Windows.Forms.Application.DoEvents()
         btnCalibSpeedThresHold.PerformClick()
-        Check = -1
-        Check = ResetECU(2)
-        If Check >= 0 Then
-        End If
+        ResetECU(2)
 
 
 ' Reached both after a full update and from the save-only path for current software.
@@ -639,8 +627,7 @@ Finish:
         ' Event storage is cleared only while status is still 1. Its Boolean result does not stop
         ' verification or the save.
         If gReflashStatus = 1 Then
-            Dim blnEraseStorage As Boolean
-            blnEraseStorage = ClearErrorStorage()
+            ClearErrorStorage()
         End If
 
         lblStatus.Text = "Verifying Parameter file, Please Wait......"
@@ -806,7 +793,6 @@ CheckVersion:
     End Function
     Public Function ConnectToECU() As Boolean
         Dim Check As Int64
-        Dim dblShellResult As Double
         Dim i As Integer
         Dim sBuff() As Byte
         Dim Vendor As String
@@ -878,8 +864,6 @@ CheckVersion:
         If SWPartNumberVerifier = "2460677002" Then
             Dim ProductionData(27) As Byte
             Dim ProductionDataHex(27) As String
-            Dim VETADRDR1(16) As Byte
-            Dim VETADRA(31) As Byte
 
             Check = ReadDataByID(28, ProductionData(0), &HF1, &HF0)
 
@@ -899,7 +883,6 @@ CheckVersion:
         ElseIf SWPartNumberVerifier = "2460671262" Then
             Dim ProductionData(25) As Byte
             Dim ProductionDataHex(25) As String
-            Dim VETADRDR(31) As Byte
 
             Check = ReadDataByID(26, ProductionData(0), &HF1, &HF0)
             If Check >= 0 Then
@@ -914,7 +897,6 @@ CheckVersion:
         ElseIf SWPartNumberVerifier = "2460671602" Then
             Dim ProductionData(25) As Byte
             Dim ProductionDataHex(25) As String
-            Dim VETADRDR(31) As Byte
 
             Check = ReadDataByID(26, ProductionData(0), &HF1, &HF0)
 
@@ -930,9 +912,8 @@ CheckVersion:
         ElseIf SWPartNumberVerifier = "FFFFFFFFFF" Or SWPartNumberVerifier = "0707070707" Then
             ' Both of these values take the same 26-byte path as the recognized software part
             ' numbers.
-            Dim ProductionData(25) As Byte       'Ecu production data
+            Dim ProductionData(25) As Byte
             Dim ProductionDataHex(25) As String
-            Dim VETADRDR(31) As Byte      'SW Version name
 
             Check = ReadDataByID(26, ProductionData(0), &HF1, &HF0)
 
@@ -980,7 +961,7 @@ SelectAdapter:
         If gReflashStatus = 2 Then
             MsgBox("Ensure that the correct adapter is selected in the following window, then retry connecting to the ECU.")
             Me.TopMost = False
-            dblShellResult = Shell(CurDir() + "\Adapter_Selection.exe", vbNormalFocus, True)
+            Shell(CurDir() + "\Adapter_Selection.exe", vbNormalFocus, True)
             Me.TopMost = True
             ConnectToECU()
             Exit Function
@@ -1016,10 +997,8 @@ SelectAdapter:
 
         'AEBS
         System.Threading.Thread.Sleep(100)
-        Check = ResetECU(&H70)
+        ResetECU(&H70)
         System.Threading.Thread.Sleep(100)
-        If Check >= 0 Then
-        End If
 
         sBuf1(0) = &H1
         sBuf1(1) = &HFE
@@ -1028,10 +1007,8 @@ SelectAdapter:
         System.Threading.Thread.Sleep(200)
         ' A routine with four bytes, then one with three, both sharing the three-byte response
         ' buffer. The first result is ignored; the second is only reported.
-        Check = RoutineControl(4, sBuf1(0), sBuff(0))
+        RoutineControl(4, sBuf1(0), sBuff(0))
         System.Threading.Thread.Sleep(200)
-        If Check >= 0 Then
-        End If
 
         ' ReDim without Preserve clears the array, so all three bytes are set again below.
         ReDim sBuf1(2)
@@ -1432,11 +1409,7 @@ NOVIN:
         ConnectToECU()
     End Sub
     Private Sub btnReadVIN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReadVIN.Click
-        Dim blnReadVIN As Boolean
-        Dim numTries As Integer
-        numTries = 0
-
-        blnReadVIN = ReadVIN(numTries)
+        ReadVIN(0)
 
     End Sub
     Public Function ConnectPart2() As Boolean
@@ -1444,9 +1417,7 @@ NOVIN:
         Dim i As Integer
         Dim ProductionData(27) As Byte
         Dim ProductionDataHex(27) As String
-        Dim VETADRA(16) As Byte
         Dim SWversionnumber(31) As Byte
-        Dim SWversionname(31) As Byte
 
         ' Reads 28 bytes of F1F0 and takes barcode and part number from the same positions as
         ' ConnectToECU. gSWVersion is appended to in the same way.

@@ -105,9 +105,7 @@ Err_CollItemExists:
                     'is composed of the programming workstation DATE = YY, MM, DD in hexadecimal
                     'hardware TOOL codde (ushPrimaryID - not sure what this is)
                     ''in this case TOOL = "PT3", hexadecimal = 0x50 0x54 0x33
-                    Dim lngResult As Long
                     ReDim Array_FingerPrint(0 To 8)
-                    lngResult = -1
                     Call GetDate(bYear, bMonth, bDay)
                     Array_FingerPrint(0) = &H0
                     Array_FingerPrint(1) = &H1
@@ -147,20 +145,17 @@ OutOfHere:
     End Function
     Function functionSendKey4B(ByVal nMode As Byte, ByVal lNumbers() As UInt32) As Long
         Dim Bytes(0 To 4) As Byte
-        Dim lRet As Long
 
         'low-order byte using bitwise AND on unsigned long and 0xFF
         'but which ? 0,1,2 or 3)
         'ULNG BYTE SWAP ORDER LSB->MSB - Byte(0)
         Bytes(0) = nMode
 
-        Bytes(1) = lNumbers(1) And &HFFS
-        Bytes(2) = lNumbers(2) And &HFFS
-        Bytes(3) = lNumbers(3) And &HFFS
-        Bytes(4) = lNumbers(4) And &HFFS
-        lRet = DLLFunctions.SendKey4B(5, Bytes(0))
-        functionSendKey4B = lRet
-        Exit Function
+        Bytes(1) = lNumbers(1) And &HFF
+        Bytes(2) = lNumbers(2) And &HFF
+        Bytes(3) = lNumbers(3) And &HFF
+        Bytes(4) = lNumbers(4) And &HFF
+        functionSendKey4B = DLLFunctions.SendKey4B(5, Bytes(0))
     End Function
     Function CalcAngleDeviation(ByVal TwoByteAngle As Long) As String
         ' ENGINEERING CONVERSIONS FORMULA
@@ -169,9 +164,7 @@ OutOfHere:
     End Function
 
     Function Get_LastVendor() As String
-        Dim Last_Vendor As String = "", temp1 As String
-        Last_Vendor = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Solmeza MIRABEX\Solmeza MIRABEX PC Diagnostics\", "Vendor", Nothing)
-        Return Last_Vendor
+        Return My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Solmeza MIRABEX\Solmeza MIRABEX PC Diagnostics\", "Vendor", Nothing)
     End Function
     Function apiWriteToAddress(ByVal Data() As Byte, ByVal AddrHOB As Byte, _
       ByVal AddrLOB As Byte, ByRef FailureStage As String) As Integer
@@ -860,7 +853,6 @@ OutOfHere:
             cAccessSample = "C"
             Dim Data(0 To 3) As Byte, DataReadBack(0 To 3) As Byte
             Dim RetVal As Integer
-            Dim Index As Integer
 
             Data(0) = &H1
             Data(1) = &HF2
@@ -878,7 +870,6 @@ OutOfHere:
             cAccessSample = "E"
             Dim Data(0 To 3) As Byte, DataReadBack(0 To 3) As Byte
             Dim RetVal As Integer
-            Dim Index As Integer
 
             Data(0) = &H1
             Data(1) = &HF2
@@ -904,10 +895,9 @@ OutOfHere:
         End If
 
         Dim ReturnCode As Integer = -1
-        Dim Data As String, DataReadBack As String
         Dim subStringData As String
         Dim ByteData() As Byte, ByteDataReadBack() As Byte
-        Dim ByteCounter As Integer, Counter As Integer
+        Dim ByteCounter As Integer
         Dim CounterByte As Integer, CounterByteReadBack As Integer
         Dim decimalDidByte1() As String, decimalDidByte2() As String
         Dim hexadecimalData() As String
@@ -1000,7 +990,6 @@ OutOfHere:
             System.Threading.Thread.Sleep(1500)
             Dim Data(0 To 3) As Byte, DataReadBack(0 To 3) As Byte
             Dim RetVal As Integer
-            Dim Index As Integer
 
             RetVal = -1
 
@@ -1027,7 +1016,6 @@ OutOfHere:
             System.Threading.Thread.Sleep(1500)
             Dim Data(0 To 3) As Byte, DataReadBack(0 To 3) As Byte
             Dim RetVal As Integer
-            Dim Index As Integer
 
             RetVal = -1
 
@@ -1166,7 +1154,6 @@ OutOfHere:
         Dim XCP_Protocol_StateLength As Integer
         Dim XCP_Protocol_StateRead() As Byte
 
-        Dim Count As Integer
         Dim MIRABEX_SW_part_number() As Byte
         Dim MIRABEX_SW_part_numberLength As Integer
         Dim MIRABEX_SW_part_numberRead() As Byte
